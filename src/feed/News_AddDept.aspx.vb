@@ -51,6 +51,9 @@ Partial Class Feed_News_AddDept
         If ds.Count > 0 Then
             gvResult.DataSource = ds
             gvResult.DataBind()
+        Else
+            ds.Add(New ClsBackOffice.News_CategoryData)
+            ShowNoResultFound(ds, gvResult)
         End If
     End Sub
     Private Sub ShowNoResultFound(ByVal source As List(Of ClsBackOffice.News_CategoryData), ByVal gv As GridView)

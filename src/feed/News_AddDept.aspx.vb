@@ -76,7 +76,7 @@ Partial Class Feed_News_AddDept
             txtName.Text = ""
             txtDescript.Text = ""
         Catch ex As Exception
-            ScriptManager.RegisterStartupScript(Me.Page, GetType(String), "Test", "<script>alert('เกิดข้อผิดพลาดในการบันทึกข้อมูล');window.location='News_AddGroup.aspx'</script>", False)
+            ScriptManager.RegisterStartupScript(Me.Page, GetType(String), "Test", "<script>alert('เกิดข้อผิดพลาดในการบันทึกข้อมูล');window.location='News_AddDept.aspx?SectionID=" & HttpUtility.JavaScriptStringEncode(Request.QueryString("SectionID")) & "'</script>", False)
         End Try
 
     End Sub
@@ -118,7 +118,7 @@ Partial Class Feed_News_AddDept
                 btnCancel.Visible = False
                 btnUpdate.Visible = False
             Catch ex As Exception
-                ScriptManager.RegisterStartupScript(Me.Page, GetType(String), "Test", "<script>alert('เกิดข้อผิดพลาดในการบันทึกข้อมูล');window.location='News_AddGroup.aspx'</script>", False)
+                ScriptManager.RegisterStartupScript(Me.Page, GetType(String), "Test", "<script>alert('เกิดข้อผิดพลาดในการบันทึกข้อมูล');window.location='News_AddDept.aspx?SectionID=" & HttpUtility.JavaScriptStringEncode(Request.QueryString("SectionID")) & "'</script>", False)
             End Try
 
         End If

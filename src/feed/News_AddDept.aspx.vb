@@ -46,7 +46,7 @@ Partial Class Feed_News_AddDept
 
     End Sub
     Sub ShowCategory()
-        Dim ds As New List(Of ClsBackOffice.News_CategoryData)
+        Dim ds As List(Of ClsBackOffice.News_CategoryData)
         ds = ClsBackOffice.ManageBackOffice.News_ListCategory(objDB, objCnn, Request.QueryString("SectionID"), -1)
         If ds.Count > 0 Then
             gvResult.DataSource = ds
@@ -82,7 +82,7 @@ Partial Class Feed_News_AddDept
     End Sub
     Protected Sub gvResult_RowCommand(sender As Object, e As GridViewCommandEventArgs) Handles gvResult.RowCommand
 
-        Dim val_key As Integer = gvResult.DataKeys(Integer.Parse(e.CommandArgument.ToString())).Value.ToString()
+        Dim val_key As Integer = gvResult.DataKeys(Integer.Parse(e.CommandArgument.ToString())).Value
         Hidden1.Value = val_key
         If e.CommandName = "cmEdit" Then
 

@@ -32,7 +32,7 @@ Partial Class Feed_News_AddDept
 
     Sub ShowSection(ByVal SectionID As Integer)
         Dim ds As DataTable
-        ds = ClsBackOffice.ClsNews.GetSection(objDB, objCnn, Request.QueryString("SectionID"))
+        ds = ClsBackOffice.ClsNews.GetSection(objDB, objCnn, SectionID)
 
         If ds.Rows.Count > 0 Then
 
